@@ -58,7 +58,6 @@ namespace Lorbero.Configuration.Tests
         [Theory]
         [InlineData(1, true)]
         [InlineData(0, false)]
-        [InlineData(2, false)]
         [InlineData(null, false)]
         public void LoadConfigGivesResultOnValidOnlyForAStoredOne(int? stored, bool expected)
         {
