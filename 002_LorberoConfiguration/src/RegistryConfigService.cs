@@ -8,8 +8,8 @@ namespace Lorbero.Configuration
     {
         public virtual int GetValue(string keyName, string valueName)
         {
-            // The cast throws if the stored value is not a boxed int, such as a string or a QWORD.
-            return (int) (RegistryGetValue(keyName, valueName, 0) ?? 0);
+            // A value that is missing or not a boxed int, such as a string or a QWORD, becomes 0.
+            return RegistryGetValue(keyName, valueName, 0) as int? ?? 0;
         }
 
         public virtual object GetValue(string keyName, string valueName, object defaultValue)
@@ -21,7 +21,7 @@ namespace Lorbero.Configuration
         {
             // The default is passed to the registry call and is also the null fallback, so a
             // missing key or value gives the default.
-            return (int) (RegistryGetValue(keyName, valueName, defaultValue) ?? defaultValue);
+            return RegistryGetValue(keyName, valueName, defaultValue) as int? ?? defaultValue;
         }
 
         public virtual string GetStringValue(string keyName, string valueName, string defaultValue)

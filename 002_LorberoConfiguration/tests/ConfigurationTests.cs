@@ -51,6 +51,8 @@ namespace Lorbero.Configuration.Tests
 
             Assert.True(registry.SetValue(Key, "Title", "Proofs", RegistryValueKind.String));
             Assert.Equal("Proofs", registry.GetValue(Key, "Title", null));
+            Assert.Equal(0, registry.GetValue(Key, "Title"));
+            Assert.Equal(5, registry.GetIntValue(Key, "Title", 5));
             Assert.Equal("none", registry.GetValue(Key, "Missing", "none"));
             Assert.Equal(5, registry.GetIntValue(Key, "Missing", 5));
         }

@@ -69,11 +69,13 @@ Public Class AviationObstructionLight
     Public Sub ApplyToLabel(ByVal TargetLabel As System.Windows.Forms.Label) Implements IAviationObstructionLight.ApplyToLabel
         _targetLabel = TargetLabel
         InitializeMyTimer(AddressOf updateLabel)
+        AddHandler TargetLabel.Disposed, AddressOf myTimer.Dispose
     End Sub
 
     Public Sub ApplyToLinkLabel(ByVal TargetLinkLabel As System.Windows.Forms.LinkLabel) Implements IAviationObstructionLight.ApplyToLinkLabel
         _targetLinkLabel = TargetLinkLabel
         InitializeMyTimer(AddressOf updateLinkLabel)
+        AddHandler TargetLinkLabel.Disposed, AddressOf myTimer.Dispose
     End Sub
 
 End Class

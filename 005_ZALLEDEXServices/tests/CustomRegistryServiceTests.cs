@@ -28,6 +28,9 @@ namespace ZALLEDEX.Services.Tests
 
             Assert.True(registry.SetValue(Key, "Title", "Services", RegistryValueKind.String));
             Assert.Equal("Services", registry.GetStringValue(Key, "Title", "none"));
+            Assert.Equal(0, registry.GetValue(Key, "Title"));
+            Assert.Equal(5, registry.GetIntValue(Key, "Title", 5));
+            Assert.False(registry.LoadConfig(Key, "Title", true));
         }
 
         [Fact]
@@ -37,6 +40,7 @@ namespace ZALLEDEX.Services.Tests
             Assert.Equal("none", registry.GetValue(Key, "Missing", "none"));
             Assert.Equal(5, registry.GetIntValue(Key, "Missing", 5));
             Assert.Equal("none", registry.GetStringValue(Key, "Missing", "none"));
+            Assert.Null(registry.GetStringValue(Key, "Missing", null));
         }
 
         [Theory]

@@ -5,9 +5,8 @@ using ZALLEDEX.Services.Interfaces;
 namespace ZALLEDEX.Services.Core {
     public class CustomRegistryService : RegistryService, ICustomRegistryService {
         public int GetValue(string keyName, string valueName) {
-            // The cast to int throws if the stored value is not a DWORD, and that exception is not
-            // caught here; only a missing value becomes 0.
-            return (int)(RegistryGetValue(keyName, valueName, 0) ?? 0);
+            // A value that is missing or not a DWORD, such as a string or a QWORD, becomes 0.
+            return RegistryGetValue(keyName, valueName, 0) as int? ?? 0;
         }
 
         public object GetValue(string keyName, string valueName, object defaultValue) {
@@ -15,11 +14,11 @@ namespace ZALLEDEX.Services.Core {
         }
 
         public int GetIntValue(string keyName, string valueName, int defaultValue) {
-            return (int)(RegistryGetValue(keyName, valueName, defaultValue) ?? defaultValue);
+            return RegistryGetValue(keyName, valueName, defaultValue) as int? ?? defaultValue;
         }
 
         public string GetStringValue(string keyName, string valueName, string defaultValue) {
-            return (RegistryGetValue(keyName, valueName, defaultValue) ?? defaultValue).ToString();
+            return (RegistryGetValue(keyName, valueName, defaultValue) ?? defaultValue)?.ToString();
         }
 
         /// <summary>
