@@ -14,7 +14,7 @@ Public Class AviationObstructionLight
     ''' 255 is a multiple of 5, so R lands exactly on MinR and MaxR. The equality checks in doTick
     ''' rely on this, and it keeps Color.FromArgb within 0..255.
     ''' </summary>
-    Const Ele As Integer = 5
+    Const StepR As Integer = 5
 
     Dim R As Integer = 0
     Dim Forward As Boolean = True
@@ -38,9 +38,9 @@ Public Class AviationObstructionLight
     End Function
     Private Sub doTick()
         If (Forward) Then
-            R += Ele
+            R += StepR
         Else
-            R -= Ele
+            R -= StepR
         End If
         ' The interval is taken from the new R before the direction flips at either end.
         myTimer.Interval = GetIntervals(R)
