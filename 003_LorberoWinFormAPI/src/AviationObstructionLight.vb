@@ -16,7 +16,7 @@ Public Class AviationObstructionLight
     ''' </summary>
     Const StepR As Integer = 5
 
-    Dim R As Integer = 0
+    Dim R As Integer = MinR
     Dim Forward As Boolean = True
     Dim myTimer As Timer
 
